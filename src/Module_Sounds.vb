@@ -1,0 +1,110 @@
+''' <summary>
+''' Every routine here blocks the calling thread until its sounds end.
+''' </summary>
+Module Module_Sounds
+
+    ' Sounds
+    Friend SoundType As Integer = 1 ' 1 .. 5   =  Trumpet / Vibraphon / Plectrum / Xilophon / Organ 
+    Friend Sub PlaySound(ByVal button As Integer, ByVal time As Integer)
+        ' The button stays lit through the sound and time ms. Then all are unlit and the output
+        ' slot returns to 0.
+        If button < 1 OrElse button > 4 Then Exit Sub
+        Form1.LightButton(button)
+        Select Case SoundType
+            Case 1
+                Select Case button
+                    Case 1 : Q(C, 6)
+                    Case 2 : Q(E, 6)
+                    Case 3 : Q(G, 6)
+                    Case 4 : Q(B, 6)
+                End Select
+            Case 2
+                Select Case button
+                    Case 1 : Q(C, 7)
+                    Case 2 : Q(E, 7)
+                    Case 3 : Q(G, 7)
+                    Case 4 : Q(B, 7)
+                End Select
+            Case 3
+                Select Case button
+                    Case 1 : Q(C, 7)
+                    Case 2 : Q(E, 7)
+                    Case 3 : Q(G, 7)
+                    ' Types 3 and 4 use H, not B, for button 4.
+                    Case 4 : Q(H, 7)
+                End Select
+            Case 4
+                Select Case button
+                    Case 1 : Q(C, 8)
+                    Case 2 : Q(E, 8)
+                    Case 3 : Q(G, 8)
+                    Case 4 : Q(H, 8)
+                End Select
+            Case 5
+                Select Case button
+                    Case 1 : Q(C, 5)
+                    Case 2 : Q(E, 5)
+                    Case 3 : Q(G, 5)
+                    Case 4 : Q(B, 5)
+                End Select
+        End Select
+        System.Threading.Thread.Sleep(time)
+        Form1.LightButton(0)
+    End Sub
+    Private Const C As Integer = 523
+    Private Const E As Integer = 622
+    Private Const G As Integer = 783
+    Private Const B As Integer = 932
+    Private Const H As Integer = 988
+
+    ''' <summary>
+    ''' Integer division after the product, so Q(C, 6) passes 523 * 6 \ 100 = 31.
+    ''' </summary>
+    Private Sub Q(ByVal nota As Integer, ByVal ottava As Integer)
+        Beep(nota * ottava \ 100, 100)
+    End Sub
+
+    ' Play EndOfGame sound
+    Friend Sub PlayErrorSound()
+        Select Case SoundType
+            Case 1 : Q(G, 4)
+            Case 2 : Q(G, 5)
+            Case 3 : Q(G, 5)
+            Case 4 : Q(G, 6)
+            Case 5 : Q(B, 4)
+        End Select
+    End Sub
+    ''' <summary>
+    ''' Four calls with falling first arguments. Type 1 gives 46, 39, 31, 26.
+    ''' </summary>
+    Friend Sub PlayResetSound()
+        Select Case SoundType
+            Case 1
+                Q(B, 5)
+                Q(G, 5)
+                Q(E, 5)
+                Q(C, 5)
+            Case 2
+                Q(H, 7)
+                Q(G, 7)
+                Q(E, 7)
+                Q(C, 7)
+            Case 3
+                Q(H, 7)
+                Q(G, 7)
+                Q(E, 7)
+                Q(C, 7)
+            Case 4
+                Q(H, 8)
+                Q(G, 8)
+                Q(E, 8)
+                Q(C, 8)
+            Case 5
+                Q(B, 5)
+                Q(G, 5)
+                Q(E, 5)
+                Q(C, 5)
+        End Select
+    End Sub
+
+End Module
