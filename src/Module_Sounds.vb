@@ -1,5 +1,6 @@
 ''' <summary>
-''' Every routine here blocks the calling thread until its sounds end.
+''' Every routine here blocks the calling thread until its tones end. A sound file from the Sounds
+''' folder plays in its place where it exists.
 ''' </summary>
 Module Module_Sounds
 
@@ -10,44 +11,47 @@ Module Module_Sounds
         ' slot returns to 0.
         If button < 1 OrElse button > 4 Then Exit Sub
         Form1.LightButton(button)
-        Select Case SoundType
-            Case 1
-                Select Case button
-                    Case 1 : Q(C, 6)
-                    Case 2 : Q(E, 6)
-                    Case 3 : Q(G, 6)
-                    Case 4 : Q(B, 6)
-                End Select
-            Case 2
-                Select Case button
-                    Case 1 : Q(C, 7)
-                    Case 2 : Q(E, 7)
-                    Case 3 : Q(G, 7)
-                    Case 4 : Q(B, 7)
-                End Select
-            Case 3
-                Select Case button
-                    Case 1 : Q(C, 7)
-                    Case 2 : Q(E, 7)
-                    Case 3 : Q(G, 7)
-                    ' Types 3 and 4 use H, not B, for button 4.
-                    Case 4 : Q(H, 7)
-                End Select
-            Case 4
-                Select Case button
-                    Case 1 : Q(C, 8)
-                    Case 2 : Q(E, 8)
-                    Case 3 : Q(G, 8)
-                    Case 4 : Q(H, 8)
-                End Select
-            Case 5
-                Select Case button
-                    Case 1 : Q(C, 5)
-                    Case 2 : Q(E, 5)
-                    Case 3 : Q(G, 5)
-                    Case 4 : Q(B, 5)
-                End Select
-        End Select
+        ' A sound file plays in the background and overlaps the wait below, while the button stays lit.
+        If Not PlaySoundFile("Sound" & SoundType.ToString & button.ToString) Then
+            Select Case SoundType
+                Case 1
+                    Select Case button
+                        Case 1 : Q(C, 6)
+                        Case 2 : Q(E, 6)
+                        Case 3 : Q(G, 6)
+                        Case 4 : Q(B, 6)
+                    End Select
+                Case 2
+                    Select Case button
+                        Case 1 : Q(C, 7)
+                        Case 2 : Q(E, 7)
+                        Case 3 : Q(G, 7)
+                        Case 4 : Q(B, 7)
+                    End Select
+                Case 3
+                    Select Case button
+                        Case 1 : Q(C, 7)
+                        Case 2 : Q(E, 7)
+                        Case 3 : Q(G, 7)
+                        ' Types 3 and 4 use H, not B, for button 4.
+                        Case 4 : Q(H, 7)
+                    End Select
+                Case 4
+                    Select Case button
+                        Case 1 : Q(C, 8)
+                        Case 2 : Q(E, 8)
+                        Case 3 : Q(G, 8)
+                        Case 4 : Q(H, 8)
+                    End Select
+                Case 5
+                    Select Case button
+                        Case 1 : Q(C, 5)
+                        Case 2 : Q(E, 5)
+                        Case 3 : Q(G, 5)
+                        Case 4 : Q(B, 5)
+                    End Select
+            End Select
+        End If
         System.Threading.Thread.Sleep(time)
         Form1.LightButton(0)
     End Sub
@@ -66,6 +70,7 @@ Module Module_Sounds
 
     ' Play EndOfGame sound
     Friend Sub PlayErrorSound()
+        If PlaySoundFile("Stop") Then Exit Sub
         Select Case SoundType
             Case 1 : Q(G, 4)
             Case 2 : Q(G, 5)
@@ -78,6 +83,7 @@ Module Module_Sounds
     ''' Four calls with falling first arguments. Type 1 gives 46, 39, 31, 26.
     ''' </summary>
     Friend Sub PlayResetSound()
+        If PlaySoundFile("Start") Then Exit Sub
         Select Case SoundType
             Case 1
                 Q(B, 5)
@@ -105,6 +111,36 @@ Module Module_Sounds
                 Q(E, 5)
                 Q(C, 5)
         End Select
+    End Sub
+
+
+    Private Function PlaySoundFile(ByVal name As String) As Boolean
+        ' With SoundType 3 and button 2 the name is Sound32, for Sounds\Sound32.wav. A missing file
+        ' returns False, and the caller plays its tones.
+        Dim FileName As String = Application.StartupPath & "\Sounds\" & name & ".wav"
+        If Not IO.File.Exists(FileName) Then Return False
+        My.Computer.Audio.Play(FileName, AudioPlayMode.Background)
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' A tone of frequency Hz for duration ms, built as 16-bit mono PCM WAV data in memory.
+    ''' </summary>
+    Friend Sub Beep(ByVal frequency As Integer, ByVal duration As Integer)
+        Const Rate As Integer = 44100
+        Dim samples As Integer = Rate * duration \ 1000
+        Dim wav As New IO.MemoryStream()
+        Dim w As New IO.BinaryWriter(wav, System.Text.Encoding.ASCII)
+        w.Write("RIFF".ToCharArray()) : w.Write(36 + samples * 2)
+        w.Write("WAVEfmt ".ToCharArray()) : w.Write(16)
+        ' PCM, one channel, Rate samples of two bytes each per second
+        w.Write(CShort(1)) : w.Write(CShort(1)) : w.Write(Rate) : w.Write(Rate * 2)
+        w.Write(CShort(2)) : w.Write(CShort(16))
+        w.Write("data".ToCharArray()) : w.Write(samples * 2)
+        For i As Integer = 0 To samples - 1
+            w.Write(CShort(8000 * Math.Sin(2 * Math.PI * frequency * i / Rate)))
+        Next
+        My.Computer.Audio.Play(wav.ToArray(), AudioPlayMode.WaitToComplete)
     End Sub
 
 End Module
