@@ -89,7 +89,7 @@ Public Class ProgramFixture
         Return WaitFor(Function() Logged().Contains(text))
     End Function
 
-    Friend Shared Function WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal ms As Integer = 10000) As Boolean
+    Friend Function WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal ms As Integer = 10000) As Boolean
         Dim sw = Diagnostics.Stopwatch.StartNew()
         Do Until condition()
             If sw.ElapsedMilliseconds > ms Then Return False
