@@ -1,7 +1,7 @@
 <Collection("Program")>
 Public Class GameTests
     Private ReadOnly P As ProgramFixture
-    Private Const Start As String = "WelneMex" & vbCrLf & vbCrLf & "Click here or press two buttons to start game"
+    Private Const Score1 As String = "YOUR SCORE IS 1" & vbCrLf & vbCrLf & "Click here or press two buttons"
 
     Public Sub New(ByVal fixture As ProgramFixture)
         P = fixture
@@ -29,11 +29,11 @@ Public Class GameTests
         steps = P.Steps()
         Assert.Equal(3, steps.Length)
         P.Click(ButtonOf(steps(1) Mod 4 + 1))
-        Assert.True(P.WaitForMessage("YOUR SCORE IS 1" & vbCrLf & vbCrLf & "Click here or press two buttons"))
+        Assert.True(P.WaitForMessage(Score1))
         P.Click(P.Form.Label1)
-        Assert.True(P.WaitForMessage(Start))
+        Assert.True(P.WaitForMessage(ProgramFixture.StartMessage))
         Assert.Equal({"Game started", "Simon says...", "Please repeat", "OK 1", "Simon says...", "Please repeat",
-                      "YOUR SCORE IS 1" & vbCrLf & vbCrLf & "Click here or press two buttons", Start}, P.Logged())
+                      Score1, ProgramFixture.StartMessage}, P.Logged())
     End Sub
 
     <Fact>

@@ -13,6 +13,7 @@ Public Class ProgramFixture
     Friend ReadOnly Lights As New List(Of String)
 
     Friend Shared ReadOnly IniFile As String = IO.Path.Combine(Application.StartupPath, "WelneMex_INI.txt")
+    Friend Const StartMessage As String = "WelneMex" & vbCrLf & vbCrLf & "Click here or press two buttons to start game"
     Friend Const SoundFile As String = "/tmp/WelneMex_sound.raw"
     Private Shared ReadOnly SlotsFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "Pribevel_Slots")
 

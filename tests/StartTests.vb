@@ -13,6 +13,6 @@ Public Class StartTests
         P.Start()
         Dim shown = P.Run(Function() {P.Form.Text, P.Form.Label1.Text, P.Form.Timer1.Enabled.ToString(),
                                       (P.Form Is Global.WelneMex.My.MyProject.Forms.Form1).ToString()})
-        Assert.Equal({"WelneMex - V1.0", "WelneMex" & vbCrLf & vbCrLf & "Click here or press two buttons to start game", "True", "True"}, shown)
+        Assert.Equal({"WelneMex - V1.0", ProgramFixture.StartMessage, "True", "True"}, shown)
     End Sub
 End Class
