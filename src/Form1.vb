@@ -48,7 +48,8 @@ Public Class Form1
     End Sub
 
     Private Sub Form1_SizeChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.SizeChanged
-        UpdateControls()
+        ' A minimized window has no client area to lay out; restoring it raises SizeChanged again.
+        If WindowState <> FormWindowState.Minimized Then UpdateControls()
     End Sub
 
 #End Region
@@ -174,7 +175,9 @@ Public Class Form1
         '
         ctrl = Nothing
         ' Font size follows label width: a 287 px label gives about 19.1 pt.
-        Label1.Font = New Font(Label1.Font.Name, Label1.ClientSize.Width / 15.0F)
+        Dim oldFont As Font = Label1.Font
+        Label1.Font = New Font(oldFont.Name, Label1.ClientSize.Width / 15.0F)
+        oldFont.Dispose()
     End Sub
 
     ''' <summary>

@@ -29,7 +29,7 @@ Friend Module Module_Game
         ReDim Preserve StepArray(StepArray.Length)
         Randomize()
         ' Rnd is below 1, so the result runs from 1 to nButtons.
-        StepArray(StepArray.Length - 1) = CInt(Rnd() * (nButtons - 1)) + 1
+        StepArray(StepArray.Length - 1) = Int(Rnd() * nButtons) + 1
     End Sub
 
     ' GAME -- RESET --

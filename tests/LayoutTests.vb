@@ -23,9 +23,12 @@ Public Class LayoutTests
         Dim addStep = GetType(Global.WelneMex.Form1).Assembly.GetType("WelneMex.Module_Game") _
             .GetMethod("Game_AddNewStep", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
         P.Run(Sub()
-                  For i = 1 To 60 : addStep.Invoke(Nothing, Nothing) : Next
+                  For i = 1 To 3000 : addStep.Invoke(Nothing, Nothing) : Next
               End Sub)
-        Assert.Equal({1, 2, 3}, P.Steps().Skip(1).Distinct().OrderBy(Function(n) n))
+        Dim steps = P.Steps().Skip(1)
+        Assert.Equal({1, 2, 3}, steps.Distinct().OrderBy(Function(n) n))
+        ' Each comes up in about a third of the steps, the middle one no more often than the others.
+        Assert.InRange(steps.Count(Function(n) n = 2), 800, 1200)
         P.Click(P.Form.CheckBox_ThreeButtons)
         Assert.Equal("covered=False button4=True n=4", Layout())
         P.Click(P.Form.CheckBox_TestMode)
