@@ -36,11 +36,12 @@ Public Class ProgramFixture
                                         End Sub)
         UiThread.SetApartmentState(Threading.ApartmentState.STA)
         UiThread.Start()
-        ' The form closed last may still stand in OpenForms for a moment.
+        ' The form closed last may still stand in OpenForms for a moment. Mono creates the handle
+        ' before Load but gives the form its thread only after Load, so Invoke would run inline till then.
         Dim previous = Form
         Assert.True(WaitFor(Function()
                                 Form = Application.OpenForms.OfType(Of Global.WelneMex.Form1).LastOrDefault()
-                                Return Form IsNot Nothing AndAlso Form IsNot previous AndAlso Form.IsHandleCreated
+                                Return Form IsNot Nothing AndAlso Form IsNot previous AndAlso Form.InvokeRequired
                             End Function), failure?.ToString())
         ' Runs once Load has ended and the message loop turns.
         Run(Sub()
