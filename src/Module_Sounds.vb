@@ -124,9 +124,16 @@ Module Module_Sounds
     End Function
 
     ''' <summary>
-    ''' A tone of frequency Hz for duration ms, built as 16-bit mono PCM WAV data in memory.
+    ''' Plays a tone of frequency Hz for duration ms and returns when it ends.
     ''' </summary>
     Friend Sub Beep(ByVal frequency As Integer, ByVal duration As Integer)
+        My.Computer.Audio.Play(ToneWav(frequency, duration), AudioPlayMode.WaitToComplete)
+    End Sub
+
+    ''' <summary>
+    ''' A tone of frequency Hz for duration ms, built as 16-bit mono PCM WAV data in memory.
+    ''' </summary>
+    Friend Function ToneWav(ByVal frequency As Integer, ByVal duration As Integer) As Byte()
         Const Rate As Integer = 44100
         Dim samples As Integer = Rate * duration \ 1000
         Dim wav As New IO.MemoryStream()
@@ -140,7 +147,7 @@ Module Module_Sounds
         For i As Integer = 0 To samples - 1
             w.Write(CShort(8000 * Math.Sin(2 * Math.PI * frequency * i / Rate)))
         Next
-        My.Computer.Audio.Play(wav.ToArray(), AudioPlayMode.WaitToComplete)
-    End Sub
+        Return wav.ToArray()
+    End Function
 
 End Module

@@ -26,13 +26,7 @@ Public Class SoundTests
     Public Sub SoundFileBesideTheProgramPlaysInPlaceOfTheTone()
         ' Trumpet, button 1: Sounds\Sound11.wav, here a wave at 441 Hz.
         Dim folder = IO.Directory.CreateDirectory(IO.Path.Combine(Application.StartupPath, "Sounds"))
-        Dim wav As New IO.MemoryStream()
-        Dim w As New IO.BinaryWriter(wav, Text.Encoding.ASCII)
-        w.Write("RIFF".ToCharArray()) : w.Write(36 + 8820) : w.Write("WAVEfmt ".ToCharArray()) : w.Write(16)
-        w.Write(CShort(1)) : w.Write(CShort(1)) : w.Write(44100) : w.Write(88200) : w.Write(CShort(2)) : w.Write(CShort(16))
-        w.Write("data".ToCharArray()) : w.Write(8820)
-        For i = 0 To 4409 : w.Write(CShort(5000 * Math.Sin(2 * Math.PI * i / 100))) : Next
-        IO.File.WriteAllBytes(IO.Path.Combine(folder.FullName, "Sound11.wav"), wav.ToArray())
+        IO.File.WriteAllBytes(IO.Path.Combine(folder.FullName, "Sound11.wav"), Global.WelneMex.ToneWav(441, 100))
         Try
             Dim samples = P.Sound(Sub() Global.WelneMex.PlaySound(1, 100))
             Assert.InRange(Frequency(samples), 436, 446)
