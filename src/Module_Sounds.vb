@@ -16,39 +16,39 @@ Module Module_Sounds
             Select Case SoundType
                 Case 1
                     Select Case button
-                        Case 1 : Q(C, 6)
-                        Case 2 : Q(E, 6)
-                        Case 3 : Q(G, 6)
-                        Case 4 : Q(B, 6)
+                        Case 1 : PlayNote(C, 6)
+                        Case 2 : PlayNote(E, 6)
+                        Case 3 : PlayNote(G, 6)
+                        Case 4 : PlayNote(B, 6)
                     End Select
                 Case 2
                     Select Case button
-                        Case 1 : Q(C, 7)
-                        Case 2 : Q(E, 7)
-                        Case 3 : Q(G, 7)
-                        Case 4 : Q(B, 7)
+                        Case 1 : PlayNote(C, 7)
+                        Case 2 : PlayNote(E, 7)
+                        Case 3 : PlayNote(G, 7)
+                        Case 4 : PlayNote(B, 7)
                     End Select
                 Case 3
                     Select Case button
-                        Case 1 : Q(C, 7)
-                        Case 2 : Q(E, 7)
-                        Case 3 : Q(G, 7)
+                        Case 1 : PlayNote(C, 7)
+                        Case 2 : PlayNote(E, 7)
+                        Case 3 : PlayNote(G, 7)
                         ' Types 3 and 4 use H, not B, for button 4.
-                        Case 4 : Q(H, 7)
+                        Case 4 : PlayNote(H, 7)
                     End Select
                 Case 4
                     Select Case button
-                        Case 1 : Q(C, 8)
-                        Case 2 : Q(E, 8)
-                        Case 3 : Q(G, 8)
-                        Case 4 : Q(H, 8)
+                        Case 1 : PlayNote(C, 8)
+                        Case 2 : PlayNote(E, 8)
+                        Case 3 : PlayNote(G, 8)
+                        Case 4 : PlayNote(H, 8)
                     End Select
                 Case 5
                     Select Case button
-                        Case 1 : Q(C, 5)
-                        Case 2 : Q(E, 5)
-                        Case 3 : Q(G, 5)
-                        Case 4 : Q(B, 5)
+                        Case 1 : PlayNote(C, 5)
+                        Case 2 : PlayNote(E, 5)
+                        Case 3 : PlayNote(G, 5)
+                        Case 4 : PlayNote(B, 5)
                     End Select
             End Select
         End If
@@ -62,9 +62,9 @@ Module Module_Sounds
     Private Const H As Integer = 988
 
     ''' <summary>
-    ''' Integer division after the product, so Q(C, 6) passes 523 * 6 \ 100 = 31.
+    ''' Integer division after the product, so PlayNote(C, 6) passes 523 * 6 \ 100 = 31.
     ''' </summary>
-    Private Sub Q(ByVal nota As Integer, ByVal ottava As Integer)
+    Private Sub PlayNote(ByVal nota As Integer, ByVal ottava As Integer)
         Beep(nota * ottava \ 100, 100)
     End Sub
 
@@ -72,11 +72,11 @@ Module Module_Sounds
     Friend Sub PlayErrorSound()
         If PlaySoundFile("Stop") Then Exit Sub
         Select Case SoundType
-            Case 1 : Q(G, 4)
-            Case 2 : Q(G, 5)
-            Case 3 : Q(G, 5)
-            Case 4 : Q(G, 6)
-            Case 5 : Q(B, 4)
+            Case 1 : PlayNote(G, 4)
+            Case 2 : PlayNote(G, 5)
+            Case 3 : PlayNote(G, 5)
+            Case 4 : PlayNote(G, 6)
+            Case 5 : PlayNote(B, 4)
         End Select
     End Sub
     ''' <summary>
@@ -86,30 +86,30 @@ Module Module_Sounds
         If PlaySoundFile("Start") Then Exit Sub
         Select Case SoundType
             Case 1
-                Q(B, 5)
-                Q(G, 5)
-                Q(E, 5)
-                Q(C, 5)
+                PlayNote(B, 5)
+                PlayNote(G, 5)
+                PlayNote(E, 5)
+                PlayNote(C, 5)
             Case 2
-                Q(H, 7)
-                Q(G, 7)
-                Q(E, 7)
-                Q(C, 7)
+                PlayNote(H, 7)
+                PlayNote(G, 7)
+                PlayNote(E, 7)
+                PlayNote(C, 7)
             Case 3
-                Q(H, 7)
-                Q(G, 7)
-                Q(E, 7)
-                Q(C, 7)
+                PlayNote(H, 7)
+                PlayNote(G, 7)
+                PlayNote(E, 7)
+                PlayNote(C, 7)
             Case 4
-                Q(H, 8)
-                Q(G, 8)
-                Q(E, 8)
-                Q(C, 8)
+                PlayNote(H, 8)
+                PlayNote(G, 8)
+                PlayNote(E, 8)
+                PlayNote(C, 8)
             Case 5
-                Q(B, 5)
-                Q(G, 5)
-                Q(E, 5)
-                Q(C, 5)
+                PlayNote(B, 5)
+                PlayNote(G, 5)
+                PlayNote(E, 5)
+                PlayNote(C, 5)
         End Select
     End Sub
 
