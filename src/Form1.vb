@@ -125,8 +125,7 @@ Public Class Form1
 
     Private Sub UpdateControls()
         ' Define local variables
-        Dim W As Integer, H As Integer, dW As Integer, dH As Integer
-        Dim ctrl As CheckBox
+        Dim W As Integer, H As Integer, dW As Integer
 
         ' Decide status, width and height of keys
         If CheckBox_ThreeButtons.Checked Then
@@ -158,22 +157,19 @@ Public Class Form1
         End If
 
         ' Decide Label and back colors
-        ctrl = CheckBox_TestMode
         ' Label1 is first in Controls, so it sits in front of the buttons and covers them when it
         ' spans the client width. Test mode narrows it to end 12 px left of Button1, since its
         ' Left is 10.
-        If ctrl.Checked Then
-            ctrl.BackColor = Color.Orange
+        If CheckBox_TestMode.Checked Then
+            CheckBox_TestMode.BackColor = Color.Orange
             Label1.Width = Button1.Left - 22
         Else
-            ctrl.BackColor = Color.FromArgb(255, 255, 220)
+            CheckBox_TestMode.BackColor = Color.FromArgb(255, 255, 220)
             Label1.Width = ClientSize.Width - 20
         End If
 
         ' Common Label Height
         Label1.Height = CheckBox_TestMode.Top - 17
-        '
-        ctrl = Nothing
         ' Font size follows label width: a 287 px label gives about 19.1 pt.
         Dim oldFont As Font = Label1.Font
         Label1.Font = New Font(oldFont.Name, Label1.ClientSize.Width / 15.0F)
